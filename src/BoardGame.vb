@@ -131,7 +131,7 @@ Public Class BoardGame
     Private _label(,) As Label
 
     ''' <summary> フォームロード </summary>
-    Private Sub BoardGame_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub BoardGame_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Shown
         ' 乱数初期化
         Randomize()
         Try

@@ -10,7 +10,7 @@ Public Class CheckPointInfo
 
     Public Sub New(ByVal id As Integer, ByVal x As Integer, ByVal y As Integer, ByVal c As Integer)
         ' c is 1-based: c = 1 names the point ① and c = 2 names it ②.
-        MyBase.New(id, Chr(Asc("①") + c - 1), x, y)
+        MyBase.New(id, ChrW(AscW("①") + c - 1), x, y)
         _CheckPoint = c
         Label2.Text = Name
     End Sub

@@ -3,7 +3,7 @@ Public Class ComPlayerInfo
 
     Public Sub New(ByVal id As Integer, ByVal ncp As Integer)
         ' The name is the circled digit of the turn number, such as ③ for player 3.
-        MyBase.New(id, Chr(Asc("①") + id - 1), ncp)
+        MyBase.New(id, ChrW(AscW("①") + id - 1), ncp)
     End Sub
 
     Public Overrides Function Movement(ByVal nomination As System.Collections.Generic.Dictionary(Of BoardGame.Direction, System.Collections.Generic.IList(Of PlaceInfo)), ByVal dice As Integer, ByVal salary As Integer) As BoardGame.Direction
@@ -26,12 +26,12 @@ Public Class ComPlayerInfo
         ' The start pays the salary only once every check point item is held.
         If TypeOf p Is StartingPointInfo Then
             For i As Integer = 1 To Me.NCheckPoint
-                If Not Item(i) Then Return 0
+                If Not CheckPoint(i) Then Return 0
             Next
             Return salary
         ElseIf TypeOf p Is CheckPointInfo Then
             With CType(p, CheckPointInfo)
-                If Item(.CheckPoint) Then Return 0 Else Return salary
+                If CheckPoint(.CheckPoint) Then Return 0 Else Return salary
             End With
         ElseIf TypeOf p Is StoreInfo Then
             With CType(p, StoreInfo)

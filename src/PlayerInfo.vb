@@ -64,7 +64,7 @@ Public MustInherit Class PlayerInfo
                     ' Checkpoint 1 shows ①, and each later one shows the next character code.
                     ' Unset slots use a full-width space so the fixed-width text keeps its
                     ' columns.
-                    sb.Append(Chr(Asc("①"c) + j - 1))
+                    sb.Append(ChrW(AscW("①"c) + j - 1))
                 Else
                     sb.Append("　")
                 End If

@@ -45,7 +45,7 @@ Public Class Stage1 : Inherits StageInfo
         Select Case p.Position.Index
             Case 0, 36
                 Select Case p.Direction
-                    Case Direction.North
+                    Case Direction.None
                         Result.Add(Direction.SouthEast, New List(Of PlaceInfo))
                         Result(Direction.SouthEast).Add(p.Position)
                         ' At the start d is not consulted. Both routes cover a full lap of 37

@@ -20,7 +20,7 @@ Public MustInherit Class StageInfo
     End Property
 
 
-    Default ReadOnly Property Place(ByVal index As Integer) As PlaceInfo
+    Default ReadOnly Property Item(ByVal index As Integer) As PlaceInfo
         Get
             Return _places(index)
         End Get
@@ -90,6 +90,31 @@ Public MustInherit Class StageInfo
                 Throw New Exception
             End If
         Next
+    End Sub
+
+    ''' <summary>
+    ''' Moves p dice places along the route it picks, marking check points and paying the salary
+    ''' at the start on the way, then runs the place landed on.
+    ''' </summary>
+    Public Sub Movement(ByVal p As PlayerInfo, ByVal dice As Integer)
+        Dim routes As Dictionary(Of Direction, IList(Of PlaceInfo)) = Nomination(p, dice)
+        ' Set before Execute, because the start resets it to None.
+        p.Direction = p.Movement(routes, dice, Salary(p))
+        For k As Integer = 1 To dice
+            p.Position = routes(p.Direction)(k)
+            If TypeOf p.Position Is CheckPointInfo Then
+                p(CType(p.Position, CheckPointInfo).CheckPoint) = True
+            ElseIf TypeOf p.Position Is StartingPointInfo AndAlso IsCompleteCheckPoints(p) Then
+                Dim pay As Integer = Salary(p)
+                MsgBox(p.Name & "さんは給料" & pay & "を受け取った", vbOKOnly, String.Empty)
+                p.Money += pay
+                p.Level += 1
+                For i As Integer = 1 To NCheckPoints
+                    p(i) = False
+                Next
+            End If
+        Next
+        p.Execute()
     End Sub
 
     Function Salary(p As PlayerInfo) As Integer

@@ -6,6 +6,16 @@ Partial Public Class StoreInfo
     Private _level2 As Integer
     Private _owner As PlayerInfo
 
+    Public Sub New(ByVal id As Integer, ByVal x As Integer, ByVal y As Integer, ByVal value As Integer, ByVal area As AreaInfo)
+        MyBase.New(id, id.ToString, x, y)
+        _level1 = value
+        _area = area
+        _area.Add(Me)
+        Label1.ForeColor = My.Forms.BoardGame.ForeColors(area.Index)
+        Label2.BackColor = My.Forms.BoardGame.BackColors(area.Index)
+        Label2.Text = Price.ToString
+    End Sub
+
     ReadOnly Property Area() As AreaInfo
         Get
             Return _area
@@ -150,7 +160,7 @@ Partial Public Class StoreInfo
     ''' <summary>
     ''' This does not check MaxLevel or funds; it only charges and raises the level by i.
     ''' </summary>
-    Public Sub Increased(ByVal i As Integer)
+    Public Sub Increased(Optional ByVal i As Integer = 1)
         Dim p As PlayerInfo = Owner
         p.Money -= IncreaseCost * i
         _level2 += i
