@@ -103,7 +103,7 @@ Public Class Stage3
         Select Case p.Direction
           Case Direction.North
             dict.Add(Direction.NorthWest, New List(Of PlaceInfo))
-            dict(Direction.NorthWest).Add(Me(0))
+            dict(Direction.NorthWest).Add(p.Position)
             For i As Integer = 1 To 6
               dict(Direction.NorthWest).Add(Me(18 - i))
             Next

@@ -130,12 +130,12 @@ Public Class Stage7
                     ' Arrived moving north along rim 43-47.
                     Case Direction.North
                         c.Add(Direction.NorthWest, New List(Of PlaceInfo))
-                        c(Direction.NorthWest).Add(Me(0))
+                        c(Direction.NorthWest).Add(p.Position)
                         For i As Integer = 1 To 6
                             c(Direction.NorthWest).Add(Me(42 - i))
                         Next
                         c.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                        c(Direction.SouthWest).Add(Me(0))
+                        c(Direction.SouthWest).Add(p.Position)
                         For i As Integer = 1 To 5
                             c(Direction.SouthWest).Add(Me(6 - i))
                         Next
@@ -382,7 +382,7 @@ Public Class Stage7
                                 c(Direction.South).Add(Me(i))
                             Next
                             c.Add(Direction.NorthWest, New List(Of PlaceInfo)(l))
-                            For i As Integer = 41 To 37 Step -1
+                            For i As Integer = 41 To 36 Step -1
                                 c(Direction.NorthWest).Add(Me(i))
                             Next
                         End If

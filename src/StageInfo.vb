@@ -79,8 +79,8 @@ Public MustInherit Class StageInfo
             ElseIf map(i, 2) < 0 Then
                 _places(i) = New CheckPointInfo(i, map(i, 0), map(i, 1), -map(i, 2))
             ElseIf map(i, 2) > 0 Then
-                ' Rows 0 to 5 go to area 1, rows 6 to 11 to area 2, and so on.
-                Dim areaIndex As Integer = i \ 6 + 1
+                ' Rows 1 to 6 go to area 1, rows 7 to 12 to area 2, and so on.
+                Dim areaIndex As Integer = (i - 1) \ 6 + 1
                 ' For Rnd() strictly between 0 and 1 the value is at least 1. For example, 40
                 ' with Rnd() = 0.5 gives -Floor(40 * -0.693) = 28.
                 _places(i) = New StoreInfo(i, map(i, 0), map(i, 1), _

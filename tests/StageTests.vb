@@ -29,9 +29,38 @@ Public Class StageTests
         Next
     End Sub
 
+    ''' <summary> Seven rows, as one area: the start, ① and five stores, the last on row 6. </summary>
+    Private Class OneAreaStage : Inherits StageInfo
+        Public Overrides ReadOnly Property Index As Integer
+            Get
+                Return 8
+            End Get
+        End Property
+
+        Public Overrides ReadOnly Property MapData As Integer(,)
+            Get
+                Return {{0, 0, 0}, {1, 0, -1}, {2, 0, 10}, {3, 0, 10}, {4, 0, 10}, {5, 0, 10}, {6, 0, 10}}
+            End Get
+        End Property
+
+        Public Overrides Function Nomination(p As PlayerInfo, d As Integer) As Dictionary(Of Direction, IList(Of PlaceInfo))
+            Return Nothing
+        End Function
+    End Class
+
+    <Fact>
+    Public Sub AStoreOnTheLastRowOfAMapJoinsTheLastArea()
+        Dim stage As New OneAreaStage()
+        Assert.Equal(1, stage.NAreas)
+        Dim area As AreaInfo = Store(stage, 6).Area
+        Assert.Equal(1, area.Index)
+        Assert.Same(Store(stage, 2), area(1))
+        Assert.Same(Store(stage, 6), area(5))
+    End Sub
+
     ''' <summary>
     ''' From the start, every place and heading a move can end on offers, for every roll, routes
-    ''' that reach at least dice places on.
+    ''' that start on that place and reach at least dice places on.
     ''' </summary>
     <Theory, MemberData(NameOf(Stages))>
     Public Sub EveryReachablePlaceAndHeadingOffersRoutesLongEnoughForTheRoll(n As Integer)
@@ -50,6 +79,7 @@ Public Class StageTests
                 Assert.NotEmpty(routes)
                 For Each route In routes
                     Assert.True(route.Value.Count > dice, $"stage {n}, place {state.Key.Index}, {state.Value}, dice {dice}")
+                    Assert.Same(state.Key, route.Value(0))
                     Dim landing As PlaceInfo = route.Value(dice)
                     todo.Enqueue(New KeyValuePair(Of PlaceInfo, Direction)(landing, If(TypeOf landing Is StartingPointInfo, Direction.None, route.Key)))
                 Next
