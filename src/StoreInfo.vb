@@ -2,13 +2,13 @@ Partial Public Class StoreInfo
     Inherits PlaceInfo
 
     Private _area As AreaInfo
-    Private _level1 As Integer
-    Private _level2 As Integer
+    Private _value As Integer
+    Private _level As Integer
     Private _owner As PlayerInfo
 
     Public Sub New(ByVal id As Integer, ByVal x As Integer, ByVal y As Integer, ByVal value As Integer, ByVal area As AreaInfo)
         MyBase.New(id, id.ToString, x, y)
-        _level1 = value
+        _value = value
         _area = area
         _area.Add(Me)
         Label1.ForeColor = My.Forms.BoardGame.ForeColors(area.Index)
@@ -24,7 +24,7 @@ Partial Public Class StoreInfo
     
     ReadOnly Property Level() As Integer
         Get
-            Return _level2
+            Return _level
         End Get
     End Property
 
@@ -35,17 +35,16 @@ Partial Public Class StoreInfo
         Set(ByVal value As PlayerInfo)
             ' Fees depend on how many stores in the area each owner holds. After the change,
             ' the fee labels of both the old and the new owner's stores are refreshed.
-            Dim p0 As PlayerInfo = _owner
-            Dim p1 As PlayerInfo = value
+            Dim oldOwner As PlayerInfo = _owner
             _owner = value
-            If Not IsNothing(p0) Then
-                p0.RemoveStore(Me)
-                p0.LabelAssets.Text = p0.TotalAssets.ToString
+            If Not IsNothing(oldOwner) Then
+                oldOwner.RemoveStore(Me)
+                oldOwner.LabelAssets.Text = oldOwner.TotalAssets.ToString
             End If
-            If Not IsNothing(p1) Then
-                Label1.BackColor = My.Forms.BoardGame.PlayerBackColors(p1.Index)
-                p1.AddStore(Me)
-                p1.LabelAssets.Text = p1.TotalAssets.ToString
+            If Not IsNothing(value) Then
+                Label1.BackColor = My.Forms.BoardGame.PlayerBackColors(value.Index)
+                value.AddStore(Me)
+                value.LabelAssets.Text = value.TotalAssets.ToString
             Else
                 Label1.BackColor = My.Forms.BoardGame.PlayerBackColors(0)
                 Label2.Text = Price.ToString
@@ -55,13 +54,13 @@ Partial Public Class StoreInfo
             For i As Integer = 1 To 5
                 Dim store As StoreInfo = _area(i)
                 If Not IsNothing(store.Owner) Then
-                    If Not IsNothing(p0) Then
-                        If store.Owner.Index.Equals(p0.Index) Then
+                    If Not IsNothing(oldOwner) Then
+                        If store.Owner.Index.Equals(oldOwner.Index) Then
                             store.Label2.Text = store.Fee.ToString
                         End If
                     End If
-                    If Not IsNothing(p1) Then
-                        If store.Owner.Index.Equals(p1.Index) Then
+                    If Not IsNothing(value) Then
+                        If store.Owner.Index.Equals(value.Index) Then
                             store.Label2.Text = store.Fee.ToString
                         End If
                     End If
@@ -84,7 +83,7 @@ Partial Public Class StoreInfo
 
     ReadOnly Property Price() As Integer
         Get
-            Return IncreaseCost * (_level2 + 1)
+            Return IncreaseCost * (_level + 1)
         End Get
     End Property
 
@@ -92,30 +91,30 @@ Partial Public Class StoreInfo
     ReadOnly Property Fee() As Integer
         Get
             If IsNothing(Owner) Then
-                Return 4 * _level1 * _level2
+                Return 4 * _value * _level
             Else
                 ' The divisor runs from 5 to 1 as the owner holds 1 to 5 stores in the area.
                 ' For example, 20 * 30 * 2 / 5 = 240 with one store, and 1200 with five.
-                Return CInt(Math.Floor(20.0 * _level1 * _level2 / (6 - _area.NStores(Owner))))
+                Return CInt(Math.Floor(20.0 * _value * _level / (6 - _area.NStores(Owner))))
             End If
         End Get
     End Property
 
 
     ''' <summary>
-    ''' For example, with _level1 = 30 the cost is 320, the price at level 2 is 960, and
+    ''' For example, with _value = 30 the cost is 320, the price at level 2 is 960, and
     ''' SellPrice is 480, always half of Price.
     ''' </summary>
     ReadOnly Property IncreaseCost() As Integer
         Get
-            Return 10 * (_level1 + 2)
+            Return 10 * (_value + 2)
         End Get
     End Property
 
 
     ReadOnly Property SellPrice() As Integer
         Get
-            Return 5 * (_level1 + 2) * (_level2 + 1)
+            Return 5 * (_value + 2) * (_level + 1)
         End Get
     End Property
 
@@ -161,9 +160,8 @@ Partial Public Class StoreInfo
     ''' This does not check MaxLevel or funds; it only charges and raises the level by i.
     ''' </summary>
     Public Sub Increased(Optional ByVal i As Integer = 1)
-        Dim p As PlayerInfo = Owner
-        p.Money -= IncreaseCost * i
-        _level2 += i
+        Owner.Money -= IncreaseCost * i
+        _level += i
         Owner.LabelAssets.Text = Owner.TotalAssets.ToString
         Label2.Text = Fee.ToString
     End Sub
