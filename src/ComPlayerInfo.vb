@@ -111,21 +111,21 @@ Public Class ComPlayerInfo
     End Sub
     Public Overloads Overrides Sub Increase(ByVal s As StoreInfo)
         With s.Area.GetStores(Me)
-            Dim oneself As Integer = 0
+            Dim others As Integer = 0
             Dim cost As Integer = 0
             For Each store As StoreInfo In .AsEnumerable
                 If store.Level < store.MaxLevel Then
                     cost += store.IncreaseCost
-                    ' oneself counts unfinished stores other than s, while cost covers all
+                    ' others counts unfinished stores other than s, while cost covers all
                     ' unfinished ones including s.
                     If Not store.Index.Equals(s.Index) Then
-                    oneself += 1
+                    others += 1
                     End If
                 End If
             Next
             ' The whole area gets one level only when at least two other stores still have room
             ' and the total is affordable.
-            If oneself > 1 And cost <= Money Then
+            If others > 1 And cost <= Money Then
                 ' 1階のエリア増資
                 MsgBox(Name & "さんは第" & s.Area.Index & "エリアに増資した", vbOKOnly, String.Empty)
                 For Each store As StoreInfo In .AsEnumerable
