@@ -190,11 +190,11 @@ Public Class BoardGame
                             ' after it in turn order.
                             Dim max As Integer = p.TotalAssets
                             Dim midx As Integer = p.Index
-                            For j As Integer = 1 To 4
+                            For j As Integer = 1 To N_PLAYERS - 1
                                 Dim k As Integer = p.Index + j
                                 ' Wraps past seat 5 back to 1: for Index 4 the seats checked are
                                 ' 5, 1, 2, 3.
-                                If k > 5 Then k -= 5
+                                If k > N_PLAYERS Then k -= N_PLAYERS
                                 If _players(k).TotalAssets > max Then
                                     midx = k
                                     max = _players(k).TotalAssets
