@@ -58,7 +58,7 @@ Public Class Stage5
     Public Overrides Function Nomination(ByVal p As PlayerInfo, ByVal d As Integer) As System.Collections.Generic.Dictionary(Of Direction, System.Collections.Generic.IList(Of PlaceInfo))
         ' Dictionary.Add throws on a repeated key, so each branch below adds a given direction
         ' at most once.
-        Dim chars As New Dictionary(Of Direction, IList(Of PlaceInfo))
+        Dim result As New Dictionary(Of Direction, IList(Of PlaceInfo))
 
         ' Junction and corner indices are listed before the segment ranges. No range overlaps
         ' another, so the order of the cases does not change which one matches.
@@ -66,20 +66,20 @@ Public Class Stage5
             ' At the centre the facing is ignored and all three spokes are offered. Each list
             ' is the current square plus six more, ending at junction 6, 12 or 18.
             Case 0
-                chars.Add(Direction.SouthEast, New List(Of PlaceInfo))
-                chars(Direction.SouthEast).Add(p.Position)
+                result.Add(Direction.SouthEast, New List(Of PlaceInfo))
+                result(Direction.SouthEast).Add(p.Position)
                 For i = 1 To 6
-                    chars(Direction.SouthEast).Add(Me.Item(i))
+                    result(Direction.SouthEast).Add(Me.Item(i))
                 Next
-                chars.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                chars(Direction.SouthWest).Add(p.Position)
+                result.Add(Direction.SouthWest, New List(Of PlaceInfo))
+                result(Direction.SouthWest).Add(p.Position)
                 For i = 1 To 6
-                    chars(Direction.SouthWest).Add(Me.Item(i + 6))
+                    result(Direction.SouthWest).Add(Me.Item(i + 6))
                 Next
-                chars.Add(Direction.North, New List(Of PlaceInfo))
-                chars(Direction.North).Add(p.Position)
+                result.Add(Direction.North, New List(Of PlaceInfo))
+                result(Direction.North).Add(p.Position)
                 For i = 1 To 6
-                    chars(Direction.North).Add(Me.Item(i + 12))
+                    result(Direction.North).Add(Me.Item(i + 12))
                 Next
             ' Square 24 is a corner, not a branch, so the facing only decides which way the
             ' single path continues. Arriving heading North turns back up 23 to 18. Arriving
@@ -87,16 +87,16 @@ Public Class Stage5
             Case 24
                 Select Case p.Direction
                     Case Direction.North
-                        chars.Add(Direction.NorthWest, New List(Of PlaceInfo))
-                        chars(Direction.NorthWest).Add(p.Position)
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo))
+                        result(Direction.NorthWest).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.NorthWest).Add(Me.Item(24 - i))
+                            result(Direction.NorthWest).Add(Me.Item(24 - i))
                         Next
                     Case Direction.SouthEast
-                        chars.Add(Direction.South, New List(Of PlaceInfo))
-                        chars(Direction.South).Add(p.Position)
+                        result.Add(Direction.South, New List(Of PlaceInfo))
+                        result(Direction.South).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.South).Add(Me.Item(i + 24))
+                            result(Direction.South).Add(Me.Item(i + 24))
                         Next
                     Case Else
                         ' Any other facing means the player did not arrive along either side
@@ -109,42 +109,42 @@ Public Class Stage5
             Case 6, 30
                 Select Case p.Direction
                     Case Direction.SouthEast
-                        chars.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                        chars(Direction.SouthWest).Add(p.Position)
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo))
+                        result(Direction.SouthWest).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.SouthWest).Add(Me.Item(i + 30))
+                            result(Direction.SouthWest).Add(Me.Item(i + 30))
                         Next
-                        chars.Add(Direction.North, New List(Of PlaceInfo))
-                        chars(Direction.North).Add(p.Position)
+                        result.Add(Direction.North, New List(Of PlaceInfo))
+                        result(Direction.North).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.North).Add(Me.Item(30 - i))
+                            result(Direction.North).Add(Me.Item(30 - i))
                         Next
                     Case Direction.South
-                        chars.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                        chars(Direction.SouthWest).Add(p.Position)
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo))
+                        result(Direction.SouthWest).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.SouthWest).Add(Me.Item(i + 30))
+                            result(Direction.SouthWest).Add(Me.Item(i + 30))
                         Next
-                        chars.Add(Direction.NorthWest, New List(Of PlaceInfo))
-                        chars(Direction.NorthWest).Add(p.Position)
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo))
+                        result(Direction.NorthWest).Add(p.Position)
                         ' Five squares 5 to 1 and then square 0 make the six steps back to the
                         ' centre.
                         For i = 1 To 5
-                            chars(Direction.NorthWest).Add(Me.Item(6 - i))
+                            result(Direction.NorthWest).Add(Me.Item(6 - i))
                         Next
-                        chars(Direction.NorthWest).Add(Me.Item(0))
+                        result(Direction.NorthWest).Add(Me.Item(0))
                     Case Direction.NorthEast
-                        chars.Add(Direction.North, New List(Of PlaceInfo))
-                        chars(Direction.North).Add(p.Position)
+                        result.Add(Direction.North, New List(Of PlaceInfo))
+                        result(Direction.North).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.North).Add(Me.Item(30 - i))
+                            result(Direction.North).Add(Me.Item(30 - i))
                         Next
-                        chars.Add(Direction.NorthWest, New List(Of PlaceInfo))
-                        chars(Direction.NorthWest).Add(p.Position)
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo))
+                        result(Direction.NorthWest).Add(p.Position)
                         For i = 1 To 5
-                            chars(Direction.NorthWest).Add(Me.Item(6 - i))
+                            result(Direction.NorthWest).Add(Me.Item(6 - i))
                         Next
-                        chars(Direction.NorthWest).Add(Me.Item(0))
+                        result(Direction.NorthWest).Add(Me.Item(0))
                     Case Else
                         Throw New Exception()
                 End Select
@@ -153,16 +153,16 @@ Public Class Stage5
             Case 36
                 Select Case p.Direction
                     Case Direction.SouthEast
-                        chars.Add(Direction.NorthEast, New List(Of PlaceInfo))
-                        chars(Direction.NorthEast).Add(p.Position)
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo))
+                        result(Direction.NorthEast).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.NorthEast).Add(Me.Item(36 - i))
+                            result(Direction.NorthEast).Add(Me.Item(36 - i))
                         Next
                     Case Direction.SouthWest
-                        chars.Add(Direction.NorthWest, New List(Of PlaceInfo))
-                        chars(Direction.NorthWest).Add(p.Position)
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo))
+                        result(Direction.NorthWest).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.NorthWest).Add(Me.Item(i + 36))
+                            result(Direction.NorthWest).Add(Me.Item(i + 36))
                         Next
                     Case Else
                         Throw New Exception()
@@ -173,40 +173,40 @@ Public Class Stage5
             Case 12, 42
                 Select Case p.Direction
                     Case Direction.SouthWest
-                        chars.Add(Direction.North, New List(Of PlaceInfo))
-                        chars(Direction.North).Add(p.Position)
+                        result.Add(Direction.North, New List(Of PlaceInfo))
+                        result(Direction.North).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.North).Add(Me.Item(i + 42))
+                            result(Direction.North).Add(Me.Item(i + 42))
                         Next
-                        chars.Add(Direction.SouthEast, New List(Of PlaceInfo))
-                        chars(Direction.SouthEast).Add(p.Position)
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo))
+                        result(Direction.SouthEast).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.SouthEast).Add(Me.Item(42 - i))
+                            result(Direction.SouthEast).Add(Me.Item(42 - i))
                         Next
                     Case Direction.NorthWest
-                        chars.Add(Direction.North, New List(Of PlaceInfo))
-                        chars(Direction.North).Add(p.Position)
+                        result.Add(Direction.North, New List(Of PlaceInfo))
+                        result(Direction.North).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.North).Add(Me.Item(i + 42))
+                            result(Direction.North).Add(Me.Item(i + 42))
                         Next
-                        chars.Add(Direction.NorthEast, New List(Of PlaceInfo))
-                        chars(Direction.NorthEast).Add(p.Position)
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo))
+                        result(Direction.NorthEast).Add(p.Position)
                         For i = 1 To 5
-                            chars(Direction.NorthEast).Add(Me.Item(12 - i))
+                            result(Direction.NorthEast).Add(Me.Item(12 - i))
                         Next
-                        chars(Direction.NorthEast).Add(Me.Item(0))
+                        result(Direction.NorthEast).Add(Me.Item(0))
                     Case Direction.South
-                        chars.Add(Direction.SouthEast, New List(Of PlaceInfo))
-                        chars(Direction.SouthEast).Add(p.Position)
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo))
+                        result(Direction.SouthEast).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.SouthEast).Add(Me.Item(42 - i))
+                            result(Direction.SouthEast).Add(Me.Item(42 - i))
                         Next
-                        chars.Add(Direction.NorthEast, New List(Of PlaceInfo))
-                        chars(Direction.NorthEast).Add(p.Position)
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo))
+                        result(Direction.NorthEast).Add(p.Position)
                         For i = 1 To 5
-                            chars(Direction.NorthEast).Add(Me.Item(12 - i))
+                            result(Direction.NorthEast).Add(Me.Item(12 - i))
                         Next
-                        chars(Direction.NorthEast).Add(Me.Item(0))
+                        result(Direction.NorthEast).Add(Me.Item(0))
                     Case Else
                         Throw New Exception()
                 End Select
@@ -214,16 +214,16 @@ Public Class Stage5
             Case 48
                 Select Case p.Direction
                     Case Direction.North
-                        chars.Add(Direction.NorthEast, New List(Of PlaceInfo))
-                        chars(Direction.NorthEast).Add(p.Position)
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo))
+                        result(Direction.NorthEast).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.NorthEast).Add(Me.Item(i + 48))
+                            result(Direction.NorthEast).Add(Me.Item(i + 48))
                         Next
                     Case Direction.SouthWest
-                        chars.Add(Direction.South, New List(Of PlaceInfo))
-                        chars(Direction.South).Add(p.Position)
+                        result.Add(Direction.South, New List(Of PlaceInfo))
+                        result(Direction.South).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.South).Add(Me.Item(48 - i))
+                            result(Direction.South).Add(Me.Item(48 - i))
                         Next
                     Case Else
                         Throw New Exception()
@@ -233,40 +233,40 @@ Public Class Stage5
             Case 18, 54
                 Select Case p.Direction
                     Case Direction.North
-                        chars.Add(Direction.SouthEast, New List(Of PlaceInfo))
-                        chars(Direction.SouthEast).Add(p.Position)
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo))
+                        result(Direction.SouthEast).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.SouthEast).Add(Me.Item(i + 18))
+                            result(Direction.SouthEast).Add(Me.Item(i + 18))
                         Next
-                        chars.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                        chars(Direction.SouthWest).Add(p.Position)
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo))
+                        result(Direction.SouthWest).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.SouthWest).Add(Me.Item(54 - i))
+                            result(Direction.SouthWest).Add(Me.Item(54 - i))
                         Next
                     Case Direction.NorthEast
-                        chars.Add(Direction.SouthEast, New List(Of PlaceInfo))
-                        chars(Direction.SouthEast).Add(p.Position)
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo))
+                        result(Direction.SouthEast).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.SouthEast).Add(Me.Item(i + 18))
+                            result(Direction.SouthEast).Add(Me.Item(i + 18))
                         Next
-                        chars.Add(Direction.South, New List(Of PlaceInfo))
-                        chars(Direction.South).Add(p.Position)
+                        result.Add(Direction.South, New List(Of PlaceInfo))
+                        result(Direction.South).Add(p.Position)
                         For i = 1 To 5
-                            chars(Direction.South).Add(Me.Item(18 - i))
+                            result(Direction.South).Add(Me.Item(18 - i))
                         Next
-                        chars(Direction.South).Add(Me.Item(0))
+                        result(Direction.South).Add(Me.Item(0))
                     Case Direction.NorthWest
-                        chars.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                        chars(Direction.SouthWest).Add(p.Position)
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo))
+                        result(Direction.SouthWest).Add(p.Position)
                         For i = 1 To 6
-                            chars(Direction.SouthWest).Add(Me.Item(54 - i))
+                            result(Direction.SouthWest).Add(Me.Item(54 - i))
                         Next
-                        chars.Add(Direction.South, New List(Of PlaceInfo))
-                        chars(Direction.South).Add(p.Position)
+                        result.Add(Direction.South, New List(Of PlaceInfo))
+                        result(Direction.South).Add(p.Position)
                         For i = 1 To 5
-                            chars(Direction.South).Add(Me.Item(18 - i))
+                            result(Direction.South).Add(Me.Item(18 - i))
                         Next
-                        chars(Direction.South).Add(Me.Item(0))
+                        result(Direction.South).Add(Me.Item(0))
                     Case Else
                         Throw New Exception
                 End Select
@@ -290,21 +290,21 @@ Public Class Stage5
                             ' Each branch gets its own copy of the tube, because the two exits
                             ' append different squares. Sharing one list would merge both
                             ' paths into it.
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
                             ' The key is the heading taken out of the junction, even though
                             ' this path turns at corner 36 further on.
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             ' Twelve squares run from junction 6/30 through corner 36 to
                             ' junction 42, enough to reach the next choice point.
                             For i = 31 To 42
-                                chars(Direction.SouthWest).Add(Me.Item(i))
+                                result(Direction.SouthWest).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             ' Twelve squares run back through corner 24 to junction 18.
                             For i = 29 To 18 Step -1
-                                chars(Direction.North).Add(Me.Item(i))
+                                result(Direction.North).Add(Me.Item(i))
                             Next
                         End If
                     Case Direction.NorthWest
@@ -318,18 +318,18 @@ Public Class Stage5
                         ' For example, index 4 with d = 4 gives 0 >= 0, so only NorthWest is
                         ' returned.
                         If (p.Position.Index - d >= 0) Then
-                            chars.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             ' Arriving at the centre from spoke 1 to 5, the other two spokes
                             ' are offered. The first square of each is 7 or 13.
                             For i = 7 To 12
-                                chars(Direction.SouthWest).Add(Me.Item(i))
+                                result(Direction.SouthWest).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             For i = 13 To 18
-                                chars(Direction.North).Add(Me.Item(i))
+                                result(Direction.North).Add(Me.Item(i))
                             Next
                         End If
                     Case Else
@@ -349,16 +349,16 @@ Public Class Stage5
                         ' square 0 and only NorthEast is returned. With d = 4, the player
                         ' passes the centre and both other spokes are offered.
                         If (p.Position.Index - d >= 6) Then
-                            chars.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             For i = 13 To 18
-                                chars(Direction.North).Add(Me.Item(i))
+                                result(Direction.North).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             For i = 1 To 6
-                                chars(Direction.SouthEast).Add(Me.Item(i))
+                                result(Direction.SouthEast).Add(Me.Item(i))
                             Next
                         End If
                     Case Direction.SouthWest
@@ -367,18 +367,18 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index + d <= 12) Then
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
                             ' Indices 43 to 54 run from junction 12/42 through corner 48 to
                             ' junction 54/18.
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             For i = 43 To 54
-                                chars(Direction.North).Add(Me.Item(i))
+                                result(Direction.North).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             For i = 41 To 30 Step -1
-                                chars(Direction.SouthEast).Add(Me.Item(i))
+                                result(Direction.SouthEast).Add(Me.Item(i))
                             Next
                         End If
                     Case Else
@@ -392,16 +392,16 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index + d <= 18) Then
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             For i = 19 To 30
-                                chars(Direction.SouthEast).Add(Me.Item(i))
+                                result(Direction.SouthEast).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             For i = 53 To 42 Step -1
-                                chars(Direction.SouthWest).Add(Me.Item(i))
+                                result(Direction.SouthWest).Add(Me.Item(i))
                             Next
                         End If
                     Case Direction.South
@@ -413,16 +413,16 @@ Public Class Stage5
                         ' Index minus 12 is the distance to the centre on this spoke. Square
                         ' 13 is one step from 0.
                         If (p.Position.Index - d >= 12) Then
-                            chars.Add(Direction.South, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.South, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             For i = 1 To 6
-                                chars(Direction.SouthEast).Add(Me.Item(i))
+                                result(Direction.SouthEast).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             For i = 7 To 12
-                                chars(Direction.SouthWest).Add(Me.Item(i))
+                                result(Direction.SouthWest).Add(Me.Item(i))
                             Next
                         End If
                     Case Else
@@ -436,14 +436,14 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index + d <= 24) Then
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
                             ' Corner 24 has only one way on, so even a roll that passes the
                             ' end of this segment yields a single path.
-                            chars.Add(Direction.South, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.South, New List(Of PlaceInfo)(tube))
                             For i = 25 To 30
-                                chars(Direction.South).Add(Me.Item(i))
+                                result(Direction.South).Add(Me.Item(i))
                             Next
                         End If
                     Case Direction.NorthWest
@@ -452,22 +452,22 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index - d >= 18) Then
-                            chars.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             ' The list starts at 53 rather than 54, because the tube already
                             ' ends on 18, which is the same square as 54.
                             For i = 53 To 48 Step -1
-                                chars(Direction.SouthWest).Add(Me.Item(i))
+                                result(Direction.SouthWest).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.South, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.South, New List(Of PlaceInfo)(tube))
                             ' Square 17 follows 18 on the spoke, and square 0 ends the six
                             ' steps to the centre.
                             For i = 17 To 13 Step -1
-                                chars(Direction.South).Add(Me.Item(i))
+                                result(Direction.South).Add(Me.Item(i))
                             Next
-                            chars(Direction.South).Add(Me.Item(0))
+                            result(Direction.South).Add(Me.Item(0))
                         End If
                     Case Else
                         Throw New Exception()
@@ -480,14 +480,14 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index - d >= 24) Then
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
                             ' Passing corner 24 heading north leads along 23 down to 18, so
                             ' the key changes to NorthWest.
                             For i = 23 To 18 Step -1
-                                chars(Direction.NorthWest).Add(Me.Item(i))
+                                result(Direction.NorthWest).Add(Me.Item(i))
                             Next
                         End If
                     Case Direction.South
@@ -496,20 +496,20 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index + d <= 30) Then
-                            chars.Add(Direction.South, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.South, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             For i = 31 To 36
-                                chars(Direction.SouthWest).Add(Me.Item(i))
+                                result(Direction.SouthWest).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
                             ' Square 30 is the same junction as 6, so the spoke toward the
                             ' centre continues with 5 to 1 and then 0.
                             For i = 5 To 1 Step -1
-                                chars(Direction.NorthWest).Add(Me.Item(i))
+                                result(Direction.NorthWest).Add(Me.Item(i))
                             Next
-                            chars(Direction.NorthWest).Add(Me.Item(0))
+                            result(Direction.NorthWest).Add(Me.Item(0))
                         End If
                     Case Else
                         Throw New Exception()
@@ -522,18 +522,18 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index - d >= 30) Then
-                            chars.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             For i = 29 To 24 Step -1
-                                chars(Direction.North).Add(Me.Item(i))
+                                result(Direction.North).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
                             For i = 5 To 1 Step -1
-                                chars(Direction.NorthWest).Add(Me.Item(i))
+                                result(Direction.NorthWest).Add(Me.Item(i))
                             Next
-                            chars(Direction.NorthWest).Add(Me.Item(0))
+                            result(Direction.NorthWest).Add(Me.Item(0))
                         End If
                     Case Direction.SouthWest
                         Dim tube As New List(Of PlaceInfo)
@@ -541,12 +541,12 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index + d <= 36) Then
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
                             For i = 37 To 42
-                                chars(Direction.NorthWest).Add(Me.Item(i))
+                                result(Direction.NorthWest).Add(Me.Item(i))
                             Next
                         End If
                     Case Else
@@ -560,12 +560,12 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index - d >= 36) Then
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
                             For i = 35 To 30 Step -1
-                                chars(Direction.NorthEast).Add(Me.Item(i))
+                                result(Direction.NorthEast).Add(Me.Item(i))
                             Next
                         End If
                     Case Direction.NorthWest
@@ -574,18 +574,18 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index + d <= 42) Then
-                            chars.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthWest, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             For i = 43 To 48
-                                chars(Direction.North).Add(Me.Item(i))
+                                result(Direction.North).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
                             For i = 11 To 7 Step -1
-                                chars(Direction.NorthEast).Add(Me.Item(i))
+                                result(Direction.NorthEast).Add(Me.Item(i))
                             Next
-                            chars(Direction.NorthEast).Add(Me.Item(0))
+                            result(Direction.NorthEast).Add(Me.Item(0))
                         End If
                     Case Else
                         Throw New Exception()
@@ -598,12 +598,12 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index + d <= 48) Then
-                            chars.Add(Direction.North, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.North, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
                             For i = 49 To 54
-                                chars(Direction.NorthEast).Add(Me.Item(i))
+                                result(Direction.NorthEast).Add(Me.Item(i))
                             Next
                         End If
                     Case Direction.South
@@ -612,18 +612,18 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index - d >= 42) Then
-                            chars.Add(Direction.South, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.South, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             For i = 41 To 36 Step -1
-                                chars(Direction.SouthEast).Add(Me.Item(i))
+                                result(Direction.SouthEast).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
                             For i = 11 To 7 Step -1
-                                chars(Direction.NorthEast).Add(Me.Item(i))
+                                result(Direction.NorthEast).Add(Me.Item(i))
                             Next
-                            chars(Direction.NorthEast).Add(Me.Item(0))
+                            result(Direction.NorthEast).Add(Me.Item(0))
                         End If
                     Case Else
                         Throw New Exception()
@@ -638,18 +638,18 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index + d <= 54) Then
-                            chars.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.NorthEast, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthEast, New List(Of PlaceInfo)(tube))
                             For i = 19 To 24
-                                chars(Direction.SouthEast).Add(Me.Item(i))
+                                result(Direction.SouthEast).Add(Me.Item(i))
                             Next
-                            chars.Add(Direction.South, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.South, New List(Of PlaceInfo)(tube))
                             For i = 17 To 13 Step -1
-                                chars(Direction.South).Add(Me.Item(i))
+                                result(Direction.South).Add(Me.Item(i))
                             Next
-                            chars(Direction.South).Add(Me.Item(0))
+                            result(Direction.South).Add(Me.Item(0))
                         End If
                     Case Direction.SouthWest
                         Dim tube As New List(Of PlaceInfo)
@@ -657,14 +657,14 @@ Public Class Stage5
                             tube.Add(Me.Item(i))
                         Next
                         If (p.Position.Index - d >= 48) Then
-                            chars.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.SouthWest, New List(Of PlaceInfo)(tube))
                             Exit Select
                         Else
-                            chars.Add(Direction.South, New List(Of PlaceInfo)(tube))
+                            result.Add(Direction.South, New List(Of PlaceInfo)(tube))
                             ' Passing corner 48 leads down 47 to 42, so the key changes to
                             ' South.
                             For i = 47 To 42 Step -1
-                                chars(Direction.South).Add(Me.Item(i))
+                                result(Direction.South).Add(Me.Item(i))
                             Next
                         End If
                     Case Else
@@ -677,7 +677,7 @@ Public Class Stage5
 
         ' Dictionary order is not guaranteed to match the order of the Add calls, so callers
         ' should look up a path by its direction key.
-        Return chars
+        Return result
     End Function
 
 End Class
