@@ -86,7 +86,7 @@ Partial Public Class Stage6
     ''' 54, or a heading not handled for that square, throws a plain Exception.
     ''' </summary>
     Public Overloads Overrides Function Nomination(ByVal p As PlayerInfo, ByVal d As Integer) As Dictionary(Of Direction, IList(Of PlaceInfo))
-        Dim ram As New Dictionary(Of Direction, IList(Of PlaceInfo))
+        Dim result As New Dictionary(Of Direction, IList(Of PlaceInfo))
 
         ' Cases split the board by index: the centre rows, the six turning squares, then the
         ' five-square runs between them. Each run accepts two headings, one toward higher and one
@@ -98,37 +98,37 @@ Partial Public Class Stage6
             ' p.Position itself.
             Case 0, 18, 36, 54
                 ''åˆ†åˆ‡ã‚Œ0
-                ram.Add(Direction.East, New List(Of PlaceInfo))
-                ram(Direction.East).Add(p.Position)
+                result.Add(Direction.East, New List(Of PlaceInfo))
+                result(Direction.East).Add(p.Position)
                 ' East walks 1 to 18 and NorthEast walks 17 down to 0, covering the same loop in
                 ' opposite senses. The other two loops pair up the same way.
                 For i = 1 To 18
-                    ram(Direction.East).Add(Me.Item(i))
+                    result(Direction.East).Add(Me.Item(i))
                 Next
-                ram.Add(Direction.NorthEast, New List(Of PlaceInfo))
-                ram(Direction.NorthEast).Add(p.Position)
+                result.Add(Direction.NorthEast, New List(Of PlaceInfo))
+                result(Direction.NorthEast).Add(p.Position)
                 For i = 1 To 18
-                    ram(Direction.NorthEast).Add(Me.Item(18 - i))
+                    result(Direction.NorthEast).Add(Me.Item(18 - i))
                 Next
-                ram.Add(Direction.NorthWest, New List(Of PlaceInfo))
-                ram(Direction.NorthWest).Add(p.Position)
+                result.Add(Direction.NorthWest, New List(Of PlaceInfo))
+                result(Direction.NorthWest).Add(p.Position)
                 For i = 1 To 18
-                    ram(Direction.NorthWest).Add(Me.Item(i + 18))
+                    result(Direction.NorthWest).Add(Me.Item(i + 18))
                 Next
-                ram.Add(Direction.West, New List(Of PlaceInfo))
-                ram(Direction.West).Add(p.Position)
+                result.Add(Direction.West, New List(Of PlaceInfo))
+                result(Direction.West).Add(p.Position)
                 For i = 1 To 18
-                    ram(Direction.West).Add(Me.Item(36 - i))
+                    result(Direction.West).Add(Me.Item(36 - i))
                 Next
-                ram.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                ram(Direction.SouthWest).Add(p.Position)
+                result.Add(Direction.SouthWest, New List(Of PlaceInfo))
+                result(Direction.SouthWest).Add(p.Position)
                 For i = 1 To 18
-                    ram(Direction.SouthWest).Add(Me.Item(i + 36))
+                    result(Direction.SouthWest).Add(Me.Item(i + 36))
                 Next
-                ram.Add(Direction.SouthEast, New List(Of PlaceInfo))
-                ram(Direction.SouthEast).Add(p.Position)
+                result.Add(Direction.SouthEast, New List(Of PlaceInfo))
+                result(Direction.SouthEast).Add(p.Position)
                 For i = 1 To 18
-                    ram(Direction.SouthEast).Add(Me.Item(54 - i))
+                    result(Direction.SouthEast).Add(Me.Item(54 - i))
                 Next
 
             ' The path turns here and does not branch. So only the single onward heading is
@@ -139,16 +139,16 @@ Partial Public Class Stage6
                 ''åˆ†åˆ‡ã‚Œ1
                 Select Case p.Direction
                 Case Direction.East
-                    ram.Add(Direction.NorthWest, New List(Of PlaceInfo))
-                    ram(Direction.NorthWest).Add(p.Position)
+                    result.Add(Direction.NorthWest, New List(Of PlaceInfo))
+                    result(Direction.NorthWest).Add(p.Position)
                     For i = 1 To 12
-                        ram(Direction.NorthWest).Add(Me.Item(i + 6))
+                        result(Direction.NorthWest).Add(Me.Item(i + 6))
                     Next
                 Case Direction.SouthEast
-                    ram.Add(Direction.West, New List(Of PlaceInfo))
-                    ram(Direction.West).Add(p.Position)
+                    result.Add(Direction.West, New List(Of PlaceInfo))
+                    result(Direction.West).Add(p.Position)
                     For i = 1 To 6
-                        ram(Direction.West).Add(Me.Item(6 - i))
+                        result(Direction.West).Add(Me.Item(6 - i))
                     Next
                 Case Else
                     Throw New Exception
@@ -157,16 +157,16 @@ Partial Public Class Stage6
                 ''å¤–å‘¨å·¦ä¸‹
                 Select Case p.Direction
                 Case Direction.NorthEast
-                    ram.Add(Direction.SouthEast, New List(Of PlaceInfo))
-                    ram(Direction.SouthEast).Add(p.Position)
+                    result.Add(Direction.SouthEast, New List(Of PlaceInfo))
+                    result(Direction.SouthEast).Add(p.Position)
                     For i = 1 To 12
-                        ram(Direction.SouthEast).Add(Me.Item(12 - i))
+                        result(Direction.SouthEast).Add(Me.Item(12 - i))
                     Next
                 Case Direction.NorthWest
-                    ram.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                    ram(Direction.SouthWest).Add(p.Position)
+                    result.Add(Direction.SouthWest, New List(Of PlaceInfo))
+                    result(Direction.SouthWest).Add(p.Position)
                     For i = 1 To 6
-                        ram(Direction.SouthWest).Add(Me.Item(i + 12))
+                        result(Direction.SouthWest).Add(Me.Item(i + 12))
                     Next
                 Case Else
                     Throw New Exception
@@ -175,16 +175,16 @@ Partial Public Class Stage6
                 ''å¤–å‘¨å·¦ä¸Š
                 Select Case p.Direction
                 Case Direction.NorthEast
-                    ram.Add(Direction.SouthEast, New List(Of PlaceInfo))
-                    ram(Direction.SouthEast).Add(p.Position)
+                    result.Add(Direction.SouthEast, New List(Of PlaceInfo))
+                    result(Direction.SouthEast).Add(p.Position)
                     For i = 1 To 6
-                        ram(Direction.SouthEast).Add(Me.Item(24 - i))
+                        result(Direction.SouthEast).Add(Me.Item(24 - i))
                     Next
                 Case Direction.NorthWest
-                    ram.Add(Direction.SouthWest, New List(Of PlaceInfo))
-                    ram(Direction.SouthWest).Add(p.Position)
+                    result.Add(Direction.SouthWest, New List(Of PlaceInfo))
+                    result(Direction.SouthWest).Add(p.Position)
                     For i = 1 To 12
-                        ram(Direction.SouthWest).Add(Me.Item(i + 24))
+                        result(Direction.SouthWest).Add(Me.Item(i + 24))
                     Next
                 Case Else
                     Throw New Exception
@@ -193,16 +193,16 @@ Partial Public Class Stage6
                 ''å¤–å‘¨æœ€ä¸Š
                 Select Case p.Direction
                 Case Direction.SouthWest
-                    ram.Add(Direction.East, New List(Of PlaceInfo))
-                    ram(Direction.East).Add(p.Position)
+                    result.Add(Direction.East, New List(Of PlaceInfo))
+                    result(Direction.East).Add(p.Position)
                     For i = 1 To 6
-                        ram(Direction.East).Add(Me.Item(i + 30))
+                        result(Direction.East).Add(Me.Item(i + 30))
                     Next
                 Case Direction.West
-                    ram.Add(Direction.NorthEast, New List(Of PlaceInfo))
-                    ram(Direction.NorthEast).Add(p.Position)
+                    result.Add(Direction.NorthEast, New List(Of PlaceInfo))
+                    result(Direction.NorthEast).Add(p.Position)
                     For i = 1 To 12
-                        ram(Direction.NorthEast).Add(Me.Item(30 - i))
+                        result(Direction.NorthEast).Add(Me.Item(30 - i))
                     Next
                 Case Else
                     Throw New Exception
@@ -211,16 +211,16 @@ Partial Public Class Stage6
                 ''å¤–å‘¨å³ä¸Š
                 Select Case p.Direction
                 Case Direction.SouthWest
-                    ram.Add(Direction.East, New List(Of PlaceInfo))
-                    ram(Direction.East).Add(p.Position)
+                    result.Add(Direction.East, New List(Of PlaceInfo))
+                    result(Direction.East).Add(p.Position)
                     For i = 1 To 12
-                        ram(Direction.East).Add(Me.Item(i + 42))
+                        result(Direction.East).Add(Me.Item(i + 42))
                     Next
                 Case Direction.West
-                    ram.Add(Direction.NorthEast, New List(Of PlaceInfo))
-                    ram(Direction.NorthEast).Add(p.Position)
+                    result.Add(Direction.NorthEast, New List(Of PlaceInfo))
+                    result(Direction.NorthEast).Add(p.Position)
                     For i = 1 To 6
-                        ram(Direction.NorthEast).Add(Me.Item(42 - i))
+                        result(Direction.NorthEast).Add(Me.Item(42 - i))
                     Next
                 Case Else
                     Throw New Exception
@@ -229,16 +229,16 @@ Partial Public Class Stage6
                 ''å¤–å‘¨å³ä¸‹
                 Select Case p.Direction
                 Case Direction.East
-                    ram.Add(Direction.NorthWest, New List(Of PlaceInfo))
-                    ram(Direction.NorthWest).Add(p.Position)
+                    result.Add(Direction.NorthWest, New List(Of PlaceInfo))
+                    result(Direction.NorthWest).Add(p.Position)
                     For i = 1 To 6
-                        ram(Direction.NorthWest).Add(Me.Item(i + 48))
+                        result(Direction.NorthWest).Add(Me.Item(i + 48))
                     Next
                 Case Direction.SouthEast
-                    ram.Add(Direction.West, New List(Of PlaceInfo))
-                    ram(Direction.West).Add(p.Position)
+                    result.Add(Direction.West, New List(Of PlaceInfo))
+                    result(Direction.West).Add(p.Position)
                     For i = 1 To 12
-                        ram(Direction.West).Add(Me.Item(48 - i))
+                        result(Direction.West).Add(Me.Item(48 - i))
                     Next
                 Case Else
                     Throw New Exception
@@ -259,11 +259,11 @@ Partial Public Class Stage6
                     ' 5, 6]. d = 3 gives NorthWest [4, 5, 6, 7, ... 18], running on to the centre.
                     ' A d of zero or less never overshoots.
                     If p.Position.Index + d <= 6 Then
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                         For i = 7 To 18
-                            ram(Direction.NorthWest).Add(Me.Item(i))
+                            result(Direction.NorthWest).Add(Me.Item(i))
                         Next
 
                     End If
@@ -278,29 +278,29 @@ Partial Public Class Stage6
                     ' loop. East (1 to 18) is left out because it would retrace the spoke just
                     ' walked.
                     If p.Position.Index - d >= 0 Then
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                     Else
                         ' Each branch starts from its own copy of lp. With one shared list, every
                         ' loop's squares would pile onto the same list under all five keys.
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                         For i = 17 To 0 Step -1
-                            ram(Direction.NorthEast).Add(Me.Item(i))
+                            result(Direction.NorthEast).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                         For i = 19 To 36
-                            ram(Direction.NorthWest).Add(Me.Item(i))
+                            result(Direction.NorthWest).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                         For i = 35 To 18 Step -1
-                            ram(Direction.West).Add(Me.Item(i))
+                            result(Direction.West).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                         For i = 37 To 54
-                            ram(Direction.SouthWest).Add(Me.Item(i))
+                            result(Direction.SouthWest).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                         For i = 53 To 36 Step -1
-                            ram(Direction.SouthEast).Add(Me.Item(i))
+                            result(Direction.SouthEast).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -317,11 +317,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index - d >= 6 Then
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                         For i = 5 To 0 Step -1
-                            ram(Direction.West).Add(Me.Item(i))
+                            result(Direction.West).Add(Me.Item(i))
                         Next
                     End If
                 ' Heading NorthWest walks up to 12. Overshooting it turns SouthWest along the
@@ -332,11 +332,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index + d <= 12 Then
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                         For i = 13 To 18
-                            ram(Direction.SouthWest).Add(Me.Item(i))
+                            result(Direction.SouthWest).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -351,11 +351,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index - d >= 12 Then
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                         For i = 11 To 0 Step -1
-                            ram(Direction.SouthEast).Add(Me.Item(i))
+                            result(Direction.SouthEast).Add(Me.Item(i))
                         Next
                     End If
                 ' Overshooting the centre at 18 gives five loops. NorthEast (17 down to 0) is left
@@ -366,27 +366,27 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index + d <= 18 Then
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                         For i = 19 To 36
-                            ram(Direction.NorthWest).Add(Me.Item(i))
+                            result(Direction.NorthWest).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                         For i = 35 To 18 Step -1
-                            ram(Direction.West).Add(Me.Item(i))
+                            result(Direction.West).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                         For i = 37 To 54
-                            ram(Direction.SouthWest).Add(Me.Item(i))
+                            result(Direction.SouthWest).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                         For i = 53 To 36 Step -1
-                            ram(Direction.SouthEast).Add(Me.Item(i))
+                            result(Direction.SouthEast).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                         For i = 1 To 18
-                            ram(Direction.East).Add(Me.Item(i))
+                            result(Direction.East).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -403,27 +403,27 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index - d >= 18 Then
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                         For i = 35 To 18 Step -1
-                            ram(Direction.West).Add(Me.Item(i))
+                            result(Direction.West).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                         For i = 37 To 54
-                            ram(Direction.SouthWest).Add(Me.Item(i))
+                            result(Direction.SouthWest).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                         For i = 53 To 36 Step -1
-                            ram(Direction.SouthEast).Add(Me.Item(i))
+                            result(Direction.SouthEast).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                         For i = 1 To 18
-                            ram(Direction.East).Add(Me.Item(i))
+                            result(Direction.East).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                         For i = 17 To 0 Step -1
-                            ram(Direction.NorthEast).Add(Me.Item(i))
+                            result(Direction.NorthEast).Add(Me.Item(i))
                         Next
                     End If
                 Case Direction.NorthWest
@@ -432,11 +432,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index + d <= 24 Then
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                         For i = 25 To 36
-                            ram(Direction.SouthWest).Add(Me.Item(i))
+                            result(Direction.SouthWest).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -453,11 +453,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index + d <= 30 Then
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                         For i = 31 To 36
-                            ram(Direction.East).Add(Me.Item(i))
+                            result(Direction.East).Add(Me.Item(i))
                         Next
                     End If
                 Case Direction.NorthEast
@@ -466,11 +466,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index - d >= 24 Then
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                         For i = 23 To 18 Step -1
-                            ram(Direction.SouthEast).Add(Me.Item(i))
+                            result(Direction.SouthEast).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -488,27 +488,27 @@ Partial Public Class Stage6
                     Next
 
                     If p.Position.Index + d <= 36 Then
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                         For i = 37 To 54
-                            ram(Direction.SouthWest).Add(Me.Item(i))
+                            result(Direction.SouthWest).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                         For i = 53 To 36 Step -1
-                            ram(Direction.SouthEast).Add(Me.Item(i))
+                            result(Direction.SouthEast).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                         For i = 1 To 18
-                            ram(Direction.East).Add(Me.Item(i))
+                            result(Direction.East).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                         For i = 17 To 0 Step -1
-                            ram(Direction.NorthEast).Add(Me.Item(i))
+                            result(Direction.NorthEast).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                         For i = 19 To 36
-                            ram(Direction.NorthWest).Add(Me.Item(i))
+                            result(Direction.NorthWest).Add(Me.Item(i))
                         Next
                     End If
                 ' Heading West walks down to 30. Overshooting it turns NorthEast and runs past 24
@@ -520,11 +520,11 @@ Partial Public Class Stage6
                     Next
 
                     If p.Position.Index - d >= 30 Then
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                         For i = 29 To 18 Step -1
-                            ram(Direction.NorthEast).Add(Me.Item(i))
+                            result(Direction.NorthEast).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -541,11 +541,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index + d <= 42 Then
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                         For i = 43 To 54
-                            ram(Direction.East).Add(Me.Item(i))
+                            result(Direction.East).Add(Me.Item(i))
                         Next
                     End If
                 ' Overshooting the centre at 36 leaves out SouthWest (37 to 54), the spoke just
@@ -556,27 +556,27 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index - d >= 36 Then
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                         For i = 53 To 36 Step -1
-                            ram(Direction.SouthEast).Add(Me.Item(i))
+                            result(Direction.SouthEast).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                         For i = 1 To 18
-                            ram(Direction.East).Add(Me.Item(i))
+                            result(Direction.East).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                         For i = 17 To 0 Step -1
-                            ram(Direction.NorthEast).Add(Me.Item(i))
+                            result(Direction.NorthEast).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                         For i = 19 To 36
-                            ram(Direction.NorthWest).Add(Me.Item(i))
+                            result(Direction.NorthWest).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                         For i = 35 To 18 Step -1
-                            ram(Direction.West).Add(Me.Item(i))
+                            result(Direction.West).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -592,11 +592,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index + d <= 48 Then
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                         For i = 49 To 54
-                            ram(Direction.NorthWest).Add(Me.Item(i))
+                            result(Direction.NorthWest).Add(Me.Item(i))
                         Next
                     End If
                 ' Heading West walks down to 42. Overshooting it turns NorthEast along the spoke
@@ -607,11 +607,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index - d >= 42 Then
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                         For i = 41 To 36 Step -1
-                            ram(Direction.NorthEast).Add(Me.Item(i))
+                            result(Direction.NorthEast).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -628,27 +628,27 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index + d <= 54 Then
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.East, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.East, New List(Of PlaceInfo)(lp))
                         For i = 1 To 18
-                            ram(Direction.East).Add(Me.Item(i))
+                            result(Direction.East).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthEast, New List(Of PlaceInfo)(lp))
                         For i = 17 To 0 Step -1
-                            ram(Direction.NorthEast).Add(Me.Item(i))
+                            result(Direction.NorthEast).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.NorthWest, New List(Of PlaceInfo)(lp))
                         For i = 19 To 36
-                            ram(Direction.NorthWest).Add(Me.Item(i))
+                            result(Direction.NorthWest).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                         For i = 35 To 18 Step -1
-                            ram(Direction.West).Add(Me.Item(i))
+                            result(Direction.West).Add(Me.Item(i))
                         Next
-                        ram.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthWest, New List(Of PlaceInfo)(lp))
                         For i = 37 To 54
-                            ram(Direction.SouthWest).Add(Me.Item(i))
+                            result(Direction.SouthWest).Add(Me.Item(i))
                         Next
                     End If
                 ' Heading SouthEast walks down to 48. Overshooting it turns West and runs past 42
@@ -659,11 +659,11 @@ Partial Public Class Stage6
                         lp.Add(Me.Item(i))
                     Next
                     If p.Position.Index - d >= 48 Then
-                        ram.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.SouthEast, New List(Of PlaceInfo)(lp))
                     Else
-                        ram.Add(Direction.West, New List(Of PlaceInfo)(lp))
+                        result.Add(Direction.West, New List(Of PlaceInfo)(lp))
                         For i = 47 To 36 Step -1
-                            ram(Direction.West).Add(Me.Item(i))
+                            result(Direction.West).Add(Me.Item(i))
                         Next
                     End If
                 Case Else
@@ -675,7 +675,7 @@ Partial Public Class Stage6
                 Throw New Exception
         End Select
 
-        Return ram
+        Return result
     End Function
 
 End Class
